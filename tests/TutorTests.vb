@@ -10,13 +10,19 @@ Public Class TutorTests
         Assert.IsTrue(Main.Visible)
         Main.TxtEq1.Text = "x+3y=7"
         Main.TxtEq2.Text = "x-y=3"
-        Dim Final As New List(Of String), FinalData As New List(Of String), Wrong As Boolean = True
+        Dim Final As New List(Of String), FinalData As New List(Of String), Wrong As Boolean = True, Scroll As New List(Of Single)
         Dim Said = Answered(
             Sub()
                 Main.BtnStart.PerformClick()
                 Do While Main.BtnNext.Enabled OrElse Main.BtnJudge.Enabled
                     If Main.BtnNext.Enabled Then
                         Main.BtnNext.PerformClick()
+                        If Main.VSBProcess.Enabled AndAlso Scroll.Count = 0 Then
+                            ' longer than the pane: it shows its end, and the wheel scrolls it back
+                            Scroll.AddRange({Field(Of Single)(Main, "MaxOY"), Field(Of Single)(Main, "OY")})
+                            Raise(Main.PicProcess, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120))
+                            Scroll.Add(Field(Of Single)(Main, "OY"))
+                        End If
                         Continue Do
                     End If
                     If Wrong Then       ' a wrong answer keeps the step open
@@ -38,6 +44,9 @@ Public Class TutorTests
         Assert.AreEqual(Space(5) & "答　x=4,y=1", Final.Last)
         CollectionAssert.Contains(Final, "%$4y=4")
         Assert.AreEqual(Final.Count + 1, FinalData.Count, "the brace comes first")
+        Assert.Less(Scroll(0), 0)
+        Assert.AreEqual(Scroll(0), Scroll(1))
+        Assert.Greater(Scroll(2), Scroll(1))
         ' はい starts a new problem in the same window
         Assert.IsTrue(Main.Visible)
         Assert.IsTrue(Main.TxtEq1.Enabled)
