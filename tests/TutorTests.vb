@@ -4,6 +4,17 @@
 Public Class TutorTests
 
     <Test>
+    Public Sub StartOpensTheCourseChoiceOrWithBatchTheBatchCheck()
+        For Each Start In {(New String() {}, GetType(FormChoice)), (New String() {"/batch"}, GetType(Form2))}
+            Dim App As New Global.連立方程式指南.My.MyApplication()
+            Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            App.GetType().GetProperty("InternalCommandLine", Flags).SetValue(App, New ObjectModel.ReadOnlyCollection(Of String)(Start.Item1))
+            App.GetType().GetMethod("OnCreateMainForm", Flags).Invoke(App, Nothing)
+            Assert.IsInstanceOf(Start.Item2, App.GetType().GetProperty("MainForm", Flags).GetValue(App))
+        Next
+    End Sub
+
+    <Test>
     Public Sub ChallengeCourseWalksEveryStepToTheAnswer()
         Dim Main = OpenCourse("Challenge")
         Assert.IsFalse(Tutor.Forms.FormChoice.Visible)
