@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Drives the real forms as a user would: modal windows are answered by their button, and the
 ''' tutor's private state is read by name.
