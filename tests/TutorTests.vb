@@ -45,7 +45,7 @@ Public Class TutorTests
                     Main.TxtMyAns.Text = Field(Of String())(Main, "RightAns")(Field(Of Integer)(Main, "Odr"))
                     Main.BtnJudge.PerformClick()
                 Loop
-            End Sub, "はい",
+            End Sub, "いいえ",
             Sub()
                 Final.AddRange(Field(Of List(Of String))(Main, "Process"))
                 FinalData.AddRange(Field(Of List(Of String))(Main, "ProcessData"))
@@ -58,27 +58,31 @@ Public Class TutorTests
         Assert.Less(Scroll(0), 0)
         Assert.AreEqual(Scroll(0), Scroll(1))
         Assert.Greater(Scroll(2), Scroll(1))
-        ' はい starts a new problem in the same window
-        Assert.IsTrue(Main.Visible)
-        Assert.IsTrue(Main.TxtEq1.Enabled)
-        Assert.AreEqual("", Main.TxtEq1.Text)
+        ' いいえ closes the tutor and the course choice comes back
+        Assert.IsFalse(Main.Visible)
+        Assert.IsTrue(Tutor.Forms.FormChoice.Visible)
     End Sub
 
     <Test>
     Public Sub F1ShowsTheWholeSolutionAtOnce()
         Dim Main = OpenCourse("Challenge")
+        ' a rejection through 開始 first
+        Main.TxtEq1.Text = "x+y="
+        Main.TxtEq2.Text = "x-y=1"
+        Assert.AreEqual(1, Answered(Sub() Main.BtnStart.PerformClick()).Count)
         Main.TxtEq1.Text = "x/2+y/3=2"
         Main.TxtEq2.Text = "x-y=-1"
-        Dim Said = Answered(Sub() Raise(Main.TxtEq2, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Keys.F1)), "いいえ")
+        Dim Process As New List(Of String)
+        Dim Said = Answered(Sub() Raise(Main.TxtEq2, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Keys.F1)), "はい",
+                            Sub() Process.AddRange(Field(Of List(Of String))(Main, "Process")))
 
-        Assert.AreEqual(1, Said.Count)
-        Dim Process = Field(Of List(Of String))(Main, "Process")
+        Assert.AreEqual({"確認|もう一度やりますか？"}, Said)
         Assert.AreEqual(Space(4) & "x/2+y/3=2" & Space(2) & "…①", Process(1))
         CollectionAssert.Contains(Process, "①の両辺に6をかけて分母をはらいます。" & vbCr & Space(3) & "3x+2y=12  …③")
         Assert.AreEqual(Space(5) & "答　x=2,y=3", Process.Last)
-        ' いいえ closes the tutor and the course choice comes back
-        Assert.IsFalse(Main.Visible)
-        Assert.IsTrue(Tutor.Forms.FormChoice.Visible)
+        ' はい gives two empty boxes to type the next problem in
+        Assert.IsTrue(Main.TxtEq1.Enabled AndAlso Main.TxtEq2.Enabled)
+        Assert.AreEqual("", Main.TxtEq1.Text & Main.TxtEq2.Text)
     End Sub
 
     <Test>
@@ -214,17 +218,25 @@ Public Class TutorTests
     <Test>
     Public Sub KeypadOpensAtTheTutorsRightEdge()
         Dim Main = OpenCourse("Challenge")
+        Dim Keypads = Function()
+                          Dim Pgrep = Diagnostics.Process.Start(New ProcessStartInfo("pgrep", "-f SKSimul.exe") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                          Return Pgrep.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                      End Function
+        Dim Open = Keypads()
         Main.ソフトウェアキーボードKToolStripMenuItem.PerformClick()
         Dim Expected = (Main.Left + Main.Width) & "," & Main.Top
         Dim Geometry As String = ""
         For Wait As Integer = 1 To 100
-            Dim Search = Diagnostics.Process.Start(New ProcessStartInfo("xdotool", "search --name ^SoftwareKeyboard$ getwindowgeometry") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim Search = Diagnostics.Process.Start(New ProcessStartInfo("xdotool", "search --name ^SoftwareKeyboard$ getwindowgeometry %@") With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Geometry = Search.StandardOutput.ReadToEnd()
             Search.WaitForExit()
-            If Geometry.Contains("Position") Then Exit For
+            If Geometry.Contains("Position: " & Expected & " ") Then Exit For
             Threading.Thread.Sleep(200)
         Next
-        Diagnostics.Process.Start("pkill", "-f SKSimul.exe").WaitForExit()
+        ' only the keypad this test opened: Mono names no pid on its window, so it is the new process
+        For Each Id In Keypads().Except(Open)
+            Diagnostics.Process.GetProcessById(CInt(Id)).Kill()
+        Next
         StringAssert.Contains("Position: " & Expected & " ", Geometry)
     End Sub
 

@@ -233,8 +233,9 @@ Public Class FormMain
     '　式の成否を判断し、合格ならば解答計算に入る
 
     Private Sub Main()
-        ' Any runtime error in validation or in SimulEq jumps to ErrHandle, which resets the form
-        ' and sets Err.
+        ' Err tells of this check only: it is cleared here and set on any rejection. Any runtime
+        ' error in validation or in SimulEq jumps to ErrHandle, which resets the form and sets Err.
+        Err = False
         On Error GoTo ErrHandle
         '----- 前処理
         Dim TrimmedFm1, TrimmedFm2 As String, bl, bl2 As Boolean, L1 As List(Of String)
@@ -1035,8 +1036,8 @@ ErrHandle:
             If e.KeyCode = Keys.F1 Then
                 TxtEq1.SelectionStart = 0 : TxtEq2.SelectionStart = 0
                 Main()
-                ' Main sets Err on any rejection. The flag is cleared here so the next F1 starts
-                ' clean.
+                ' Main clears Err when it starts and sets it on any rejection, which has already
+                ' reset the form.
                 If Err Then : Err = False : Initialize() : Exit Sub
 
                 End If
@@ -1068,9 +1069,9 @@ ErrHandle:
                     End If
 
                 Loop
-                EndHandling(n)
                 TxtEq1.Enabled = False : TxtEq2.Enabled = False
                 BtnStart.Enabled = False
+                EndHandling(n)
             End If
         End If
 
