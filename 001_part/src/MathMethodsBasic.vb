@@ -24,8 +24,9 @@ Public Module MathMethodsBasic
                 R &= C
                 I += 1
             ElseIf C = "/"c OrElse C = "*"c Then
-                R &= C & ReadNumber(Fm, I + 1)
-                I += 1 + ReadNumber(Fm, I + 1).Length
+                Dim Num As String = ReadNumber(Fm, I + 1)
+                R &= C & Num
+                I += 1 + Num.Length
                 If C = "*"c AndAlso I < Fm.Length AndAlso Fm(I) = "("c Then
                     R &= "("
                     I += 1
@@ -45,8 +46,9 @@ Public Module MathMethodsBasic
                 Dim Var As String = Fm.Substring(J, I - J)
                 If Var <> "" AndAlso I < Fm.Length AndAlso Fm(I) = "/"c Then   ' x/2 → 1/2x
                     If Num = "" Then Num = "1"
-                    Num &= "/" & ReadNumber(Fm, I + 1)
-                    I = I + 1 + ReadNumber(Fm, I + 1).Length
+                    Dim Denominator As String = ReadNumber(Fm, I + 1)
+                    Num &= "/" & Denominator
+                    I += 1 + Denominator.Length
                 End If
                 If Var = "" AndAlso I < Fm.Length AndAlso Fm(I) = "("c Then
                     Var = "("
@@ -170,8 +172,9 @@ Public Module MathMethodsBasic
             Dim Factor As String = Fm.Substring(Start, Open - Start)
             Dim Finish As Integer = Close + 1
             If Finish < Fm.Length AndAlso Fm(Finish) = "/"c Then
-                Factor = Mlt(Factor, "1/" & ReadNumber(Fm, Finish + 1))
-                Finish += 1 + ReadNumber(Fm, Finish + 1).Length
+                Dim Denominator As String = ReadNumber(Fm, Finish + 1)
+                Factor = Mlt(Factor, "1/" & Denominator)
+                Finish += 1 + Denominator.Length
             End If
             TakeApart(Fm.Substring(Open + 1, Close - Open - 1))
             Dim Inner As String = ""
