@@ -96,7 +96,7 @@ Public Class MathTests
             Assert.AreEqual(Pair(1), Fm, Pair(0))
         Next
         Assert.IsTrue(New IsSimultaneous("2(x+y)/3=y & 0.5x-y=1").ResultIsSimultaneous())
-        For Each Rejected In {"xy=3&x+y=2", "x+y=3&x+z=2", "x+y=3&x=2"}
+        For Each Rejected In {"xy=3&x+y=2", "x+y=3&x+z=2", "x+y=3&x=2", "x+y=3"}
             Assert.IsFalse(New IsSimultaneous(Rejected).ResultIsSimultaneous(), Rejected)
         Next
     End Sub

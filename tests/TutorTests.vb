@@ -71,7 +71,7 @@ Public Class TutorTests
         Main.TxtEq2.Text = "x-y=1"
         Assert.AreEqual(1, Answered(Sub() Main.BtnStart.PerformClick()).Count)
         Main.TxtEq1.Text = "x/2+y/3=2"
-        Main.TxtEq2.Text = "x-y=-1"
+        Main.TxtEq2.Text = "x-y=1"
         Dim Process As New List(Of String)
         Dim Said = Answered(Sub() Raise(Main.TxtEq2, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Keys.F1)), "はい",
                             Sub() Process.AddRange(Field(Of List(Of String))(Main, "Process")))
@@ -79,7 +79,9 @@ Public Class TutorTests
         Assert.AreEqual({"確認|もう一度やりますか？"}, Said)
         Assert.AreEqual(Space(4) & "x/2+y/3=2" & Space(2) & "…①", Process(1))
         CollectionAssert.Contains(Process, "①の両辺に6をかけて分母をはらいます。" & vbCr & Space(3) & "3x+2y=12  …③")
-        Assert.AreEqual(Space(5) & "答　x=2,y=3", Process.Last)
+        ' a fraction left in a one-letter equation names no numbered equation
+        CollectionAssert.Contains(Process, "両辺に5をかけて分母をはらいます。" & vbCr & Space(3) & "5x-9=5")
+        Assert.AreEqual(Space(5) & "答　x=14/5,y=9/5", Process.Last)
         ' はい gives two empty boxes to type the next problem in
         Assert.IsTrue(Main.TxtEq1.Enabled AndAlso Main.TxtEq2.Enabled)
         Assert.AreEqual("", Main.TxtEq1.Text & Main.TxtEq2.Text)
@@ -99,6 +101,11 @@ Public Class TutorTests
             Assert.AreEqual("", Main.TxtEq1.Text)
             Assert.IsFalse(Main.BtnNext.Enabled)
         Next
+        ' a bracketed term with a zero or a point is accepted
+        Main.TxtEq1.Text = "3(0.5x)+y=5"
+        Main.TxtEq2.Text = "x-y=0"
+        Assert.IsEmpty(Answered(Sub() Main.BtnStart.PerformClick()))
+        Assert.IsTrue(Main.BtnNext.Enabled)
     End Sub
 
     <Test>

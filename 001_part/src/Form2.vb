@@ -16,10 +16,9 @@ Public Class Form2
             line = reader.ReadLine
             allLines.Add(line)
         End While
+        reader.Close()
         ' The first line is a header; an empty file throws here.
         allLines.RemoveAt(0)
-
-        reader.Close()
 
         Dim fm_left As New List(Of String)
         Dim fm_right As New List(Of String)
@@ -111,7 +110,7 @@ Public Class Form2
         Next
         DataGridView1.AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
         ' Reports the longest message list seen over all rows.
-        Label1.Text &= " " & max_msg_index.ToString()
+        Label1.Text = "配列の最大の長さ " & max_msg_index.ToString()
 
     End Sub
 End Class

@@ -467,6 +467,7 @@ ErrHandle:
 
         myPrvtFonts.Dispose()
         MyFont.Dispose()
+        meiryoFnt.Dispose()
 
     End Sub
 
@@ -517,6 +518,7 @@ ErrHandle:
         Next
         myPrvtFonts.Dispose()
         MyFont.Dispose()
+        meiryoFnt.Dispose()
 
     End Sub
 
@@ -591,6 +593,7 @@ ErrHandle:
     End Sub
 
     Private Sub SetVSBAdvice()
+        OYAdvice = 0 : VSBAdvice.Value = VSBAdvice.Minimum     ' 新しいアドバイスは先頭から表示する
         MaxOYAdvice = PicAdvice.Height - GetWorldHeight(AdviceData)
         If MaxOYAdvice < 0 Then
             VSBAdvice.Enabled = True

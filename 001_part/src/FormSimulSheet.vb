@@ -36,10 +36,8 @@ Public Class FormSimulSheet
         Dim x As Integer = xOffset
         Dim y As Integer = yOffset
         Dim l As Integer = 0
-        For Each eq As String In Fm
-            ' IndexOf returns the first match, so a repeated entry reuses that label and the later
-            ' label stays empty.
-            Dim idx As Integer = Fm.IndexOf(eq)
+        For idx As Integer = 0 To Fm.Count - 1
+            Dim eq As String = Fm(idx)
             ' Hyphens are shown as full-width minus signs; the click handler converts them back
             ' before copying.
             lbl(idx).Text = eq.Replace("-", "－")

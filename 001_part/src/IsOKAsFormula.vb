@@ -177,7 +177,7 @@ Public Class IsOKAsFormula
 
                 If IsThereVars(F11) Then
                     ' Allows e.g. "(-x)", "(x+1)" and "(2x)"; "(+x)" is rejected.
-                    reg2 = New Regex("^\(\-.+\)$|^\([^-+].*[-+].+\)$|^\([-+]\d+\)$|^\([1-9a-z²³⁴⁵⁶⁷⁸⁹]+\)$")
+                    reg2 = New Regex("^\(\-.+\)$|^\([^-+].*[-+].+\)$|^\([-+]\d+\)$|^\([0-9.a-z²³⁴⁵⁶⁷⁸⁹]+\)$")
                     If Not reg2.IsMatch(F11) Then
                         IsCorrect = False
                         ErrorMessage.Add("「" & F11 & "」が不適切です。")

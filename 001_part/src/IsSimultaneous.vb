@@ -18,8 +18,12 @@ Public Class IsSimultaneous
     Private Sub Main(ByRef Fms As String)
 
         Dim indexAND As Integer
-        ' Only the first "&" splits; without one, IndexOf gives -1 and Substring throws.
+        ' Only the first "&" splits; input without one is not a system.
         indexAND = Fms.IndexOf("&")
+        If indexAND = -1 Then
+            IsSimul = False
+            Return
+        End If
         Dim fm1 As String
         Dim fm2 As String
         fm1 = Fms.Substring(0, indexAND)

@@ -1016,7 +1016,7 @@ Public Class SimulEq
             End If
         Next  'Fmの各要素の中にある分数の分母の最小公倍数を算出。
 
-        Msg(Nm) = FN(N) & "の両辺に" & Least.ToString & "をかけて分母をはらいます。"
+        Msg(Nm) = If(CallFromLinearEq, "", FN(N) & "の") & "両辺に" & Least.ToString & "をかけて分母をはらいます。"
         Advice(Nm) = "分母の最小公倍数をかけます。分母が１つしかない場合はその数です。"
         Fm = MathMethodsBasic.MltFm(Fm, Least.ToString)   'Fmにそれをかけて分数を無くす
 
@@ -1028,8 +1028,9 @@ Public Class SimulEq
 
         RightAns(Nm) = Make(Fm)
 
-        ' When called from LinearEq the row gets no label suffix. The flag is cleared here so
-        ' later calls from Main label their rows.
+        ' When called from LinearEq the row names no equation, gets no label suffix and leaves the
+        ' label counters as they are. The flag is cleared here so later calls from Main label
+        ' their rows.
         If CallFromLinearEq = False Then
             Append(Nm) = Space(2) & DotLine & FN(N)
             Nm += 1
@@ -1037,6 +1038,7 @@ Public Class SimulEq
             CallFromLinearEq = False
             Append(Nm) = ""
             Nm += 1
+            Return
         End If
 
         If WhichFm = "1" Then
