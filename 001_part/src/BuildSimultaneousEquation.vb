@@ -68,7 +68,7 @@ Public Class BuildSimultaneousEquation
         Dim r As New Random(DateTime.Now.Millisecond)
         SimulEquation.Add(SBuild1)
         BuyTime()
-        ' The upper bound of Random.Next is exclusive, so this picks 2, 3 or 4; the call at 71
+        ' The upper bound of Random.Next is exclusive, so this picks 2, 3 or 4; the second call
         ' likewise picks 6, 7 or 8.
         Select Case r.Next(2, 5)
             Case 2 : SimulEquation.Add(SBuild2)
@@ -160,7 +160,7 @@ Public Class BuildSimultaneousEquation
                 Next
             Next
             ' One solution is kept at random for each coefficient set, and then one pair is picked
-            ' from all the sets at 150.
+            ' from all the sets at the end.
             Elements.Add(Listup(r.Next(0, Listup.Count)))
         Next
 
@@ -177,71 +177,71 @@ Public Class BuildSimultaneousEquation
 
     Private Function Build2() As String
 
-        Dim Cost As String = Build1()
-        Dim Costs() As String = Cost.Split(",")
+        Dim Pair As String = Build1()
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(0)
-        Dim CostR As String = Costs(1)
+        Dim Eq1 As String = Eqs(0)
+        Dim Eq2 As String = Eqs(1)
 
-        CostL = Exchange(CostL)
-        CostR = Exchange(CostR)
+        Eq1 = Exchange(Eq1)
+        Eq2 = Exchange(Eq2)
 
-        Cost = CostL & "," & CostR
-        Build2 = Cost
+        Pair = Eq1 & "," & Eq2
+        Build2 = Pair
 
     End Function
 
     Private Function Build3() As String
 
-        Dim Cost As String = Build1()
-        Dim Costs() As String = Cost.Split(",")
+        Dim Pair As String = Build1()
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(0)
-        Dim CostR As String = Costs(1)
+        Dim Eq1 As String = Eqs(0)
+        Dim Eq2 As String = Eqs(1)
 
-        MathMethodsBasic.Restore(CostR)
+        MathMethodsBasic.Restore(Eq2)
 
         ' A zero right side written as "=+0" is changed first so that the sign swap cannot produce
         ' "=-0".
-        If CostR.Contains("=+0") Then CostR = CostR.Replace("=+0", "=0")
+        If Eq2.Contains("=+0") Then Eq2 = Eq2.Replace("=+0", "=0")
 
         ' Every "+" becomes "-" and every "-" becomes "+" in the second equation. The "@"
         ' placeholder is needed because replacing "-" directly would also turn the signs just
         ' changed back.
-        CostR = CostR.Replace("+", "@")
-        CostR = CostR.Replace("-", "+")
-        CostR = CostR.Replace("@", "-")
+        Eq2 = Eq2.Replace("+", "@")
+        Eq2 = Eq2.Replace("-", "+")
+        Eq2 = Eq2.Replace("@", "-")
 
-        CostR = MathMethodsBasic.Make(CostR)
+        Eq2 = MathMethodsBasic.Make(Eq2)
 
-        Cost = CostL & "," & CostR
+        Pair = Eq1 & "," & Eq2
 
-        Build3 = Cost
+        Build3 = Pair
 
     End Function
 
     Private Function Build4() As String
 
-        Dim Cost As String = Build2()
+        Dim Pair As String = Build2()
 
-        Dim Costs() As String = Cost.Split(",")
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(0)
-        Dim CostR As String = Costs(1)
+        Dim Eq1 As String = Eqs(0)
+        Dim Eq2 As String = Eqs(1)
 
-        MathMethodsBasic.Restore(CostR)
+        MathMethodsBasic.Restore(Eq2)
 
-        If CostR.Contains("=+0") Then CostR = CostR.Replace("=+0", "=0")
+        If Eq2.Contains("=+0") Then Eq2 = Eq2.Replace("=+0", "=0")
 
-        CostR = CostR.Replace("+", "@")
-        CostR = CostR.Replace("-", "+")
-        CostR = CostR.Replace("@", "-")
+        Eq2 = Eq2.Replace("+", "@")
+        Eq2 = Eq2.Replace("-", "+")
+        Eq2 = Eq2.Replace("@", "-")
 
-        CostR = MathMethodsBasic.Make(CostR)
+        Eq2 = MathMethodsBasic.Make(Eq2)
 
-        Cost = CostL & "," & CostR
+        Pair = Eq1 & "," & Eq2
 
-        Build4 = Cost
+        Build4 = Pair
 
     End Function
 
@@ -284,8 +284,6 @@ Public Class BuildSimultaneousEquation
             Er1 = ResultsElements(2)
             Er2 = ResultsElements(3)
 
-            Dim Listup As New List(Of String)
-
             ' Unlike Build1, only one random solution is tried per set, and the set is dropped if
             ' a right side reaches 10 or more.
             Dim T1 = n(r.Next(0, n.Count))
@@ -322,48 +320,48 @@ Public Class BuildSimultaneousEquation
 
     Private Function Build6() As String
 
-        Dim Cost As String = Build5()
+        Dim Pair As String = Build5()
 
-        Dim Costs() As String = Cost.Split(",")
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(0)
-        Dim CostR As String = Costs(1)
+        Dim Eq1 As String = Eqs(0)
+        Dim Eq2 As String = Eqs(1)
 
-        CostL = Exchange(CostL)
-        CostR = Exchange(CostR)
+        Eq1 = Exchange(Eq1)
+        Eq2 = Exchange(Eq2)
 
-        Cost = CostL & "," & CostR
-        Build6 = Cost
+        Pair = Eq1 & "," & Eq2
+        Build6 = Pair
 
     End Function
 
     Private Function Build7() As String
 
         ' Same pair as Build5 with the two equations in reverse order.
-        Dim Cost As String = Build5()
-        Dim Costs() As String = Cost.Split(",")
+        Dim Pair As String = Build5()
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(1)
-        Dim CostR As String = Costs(0)
+        Dim Eq1 As String = Eqs(1)
+        Dim Eq2 As String = Eqs(0)
 
-        Cost = CostL & "," & CostR
+        Pair = Eq1 & "," & Eq2
 
-        Build7 = Cost
+        Build7 = Pair
 
     End Function
 
     Private Function Build8() As String
 
         ' The Build6 form with the two equations in reverse order.
-        Dim Cost As String = Build6()
-        Dim Costs() As String = Cost.Split(",")
+        Dim Pair As String = Build6()
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(1)
-        Dim CostR As String = Costs(0)
+        Dim Eq1 As String = Eqs(1)
+        Dim Eq2 As String = Eqs(0)
 
-        Cost = CostL & "," & CostR
+        Pair = Eq1 & "," & Eq2
 
-        Build8 = Cost
+        Build8 = Pair
 
     End Function
 
@@ -406,8 +404,6 @@ Public Class BuildSimultaneousEquation
             EL2 = ResultsElements(1)
             Er1 = ResultsElements(2)
             Er2 = ResultsElements(3)
-
-            Dim Listup As New List(Of String)
 
             Dim T1 = n(r.Next(0, n.Count))
             Dim T2 = n(r.Next(0, n.Count))
@@ -467,8 +463,6 @@ Public Class BuildSimultaneousEquation
             Er1 = ResultsElements(2)
             Er2 = ResultsElements(3)
 
-            Dim Listup As New List(Of String)
-
             Dim T1 = n(r.Next(0, n.Count))
             Dim T2 = n(r.Next(0, n.Count))
 
@@ -506,58 +500,58 @@ Public Class BuildSimultaneousEquation
 
     Private Function SBuild2() As String
 
-        Dim Cost As String = SBuild1()
-        Dim Costs() As String = Cost.Split(",")
+        Dim Pair As String = SBuild1()
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(0)
-        Dim CostR As String = Costs(1)
+        Dim Eq1 As String = Eqs(0)
+        Dim Eq2 As String = Eqs(1)
 
         ' Swaps the letters x and y in the first equation, using "z" as a placeholder so the first
         ' replacement is not undone.
-        CostL = CostL.Replace("y", "z")
-        CostL = CostL.Replace("x", "y")
-        CostL = CostL.Replace("z", "x")
+        Eq1 = Eq1.Replace("y", "z")
+        Eq1 = Eq1.Replace("x", "y")
+        Eq1 = Eq1.Replace("z", "x")
 
-        CostR = Exchange(CostR)
+        Eq2 = Exchange(Eq2)
 
-        Cost = CostL & "," & CostR
-        SBuild2 = Cost
+        Pair = Eq1 & "," & Eq2
+        SBuild2 = Pair
 
     End Function
 
     Private Function SBuild3() As String
 
-        Dim Cost As String = SBuild1()
-        Dim Costs() As String = Cost.Split(",")
+        Dim Pair As String = SBuild1()
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(0)
-        Dim CostR As String = Costs(1)
+        Dim Eq1 As String = Eqs(0)
+        Dim Eq2 As String = Eqs(1)
 
-        Dim k = CostL
-        CostL = CostR
-        CostR = k
+        Dim k = Eq1
+        Eq1 = Eq2
+        Eq2 = k
 
-        Cost = CostL & "," & CostR
+        Pair = Eq1 & "," & Eq2
 
-        SBuild3 = Cost
+        SBuild3 = Pair
 
     End Function
 
     Private Function SBuild4() As String
 
-        Dim Cost As String = SBuild2()
-        Dim Costs() As String = Cost.Split(",")
+        Dim Pair As String = SBuild2()
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(0)
-        Dim CostR As String = Costs(1)
+        Dim Eq1 As String = Eqs(0)
+        Dim Eq2 As String = Eqs(1)
 
-        Dim k = CostL
-        CostL = CostR
-        CostR = k
+        Dim k = Eq1
+        Eq1 = Eq2
+        Eq2 = k
 
-        Cost = CostL & "," & CostR
+        Pair = Eq1 & "," & Eq2
 
-        SBuild4 = Cost
+        SBuild4 = Pair
 
     End Function
 
@@ -567,7 +561,7 @@ Public Class BuildSimultaneousEquation
         Dim EL1, EL2, Er1, Er2 As Integer
 
         For EL1 = 2 To 5 Step 1
-            ' The second equation uses the same x coefficient as the first, and at 531 also its
+            ' The second equation uses the same x coefficient as the first, and also its
             ' negative. This lets the first equation's ax term be substituted directly.
             Er1 = EL1
             For EL2 = -5 To 5
@@ -595,8 +589,6 @@ Public Class BuildSimultaneousEquation
             EL2 = ResultsElements(1)
             Er1 = ResultsElements(2)
             Er2 = ResultsElements(3)
-
-            Dim Listup As New List(Of String)
 
             Dim T1 = n(r.Next(0, n.Count))
             Dim T2 = n(r.Next(0, n.Count))
@@ -632,60 +624,60 @@ Public Class BuildSimultaneousEquation
 
     Private Function SBuild6() As String
 
-        Dim Cost As String = SBuild5()
-        Dim Costs() As String = Cost.Split(",")
+        Dim Pair As String = SBuild5()
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(0)
-        Dim CostR As String = Costs(1)
+        Dim Eq1 As String = Eqs(0)
+        Dim Eq2 As String = Eqs(1)
 
-        CostL = CostL.Replace("x", "z")
-        CostL = CostL.Replace("y", "x")
-        CostL = CostL.Replace("z", "y")
+        Eq1 = Eq1.Replace("x", "z")
+        Eq1 = Eq1.Replace("y", "x")
+        Eq1 = Eq1.Replace("z", "y")
 
-        CostR = Exchange(CostR)
+        Eq2 = Exchange(Eq2)
 
-        Cost = CostL & "," & CostR
-        SBuild6 = Cost
+        Pair = Eq1 & "," & Eq2
+        SBuild6 = Pair
 
     End Function
 
     Private Function SBuild7() As String
 
-        Dim Cost As String = SBuild5()
-        Dim Costs() As String = Cost.Split(",")
+        Dim Pair As String = SBuild5()
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(0)
-        Dim CostR As String = Costs(1)
+        Dim Eq1 As String = Eqs(0)
+        Dim Eq2 As String = Eqs(1)
 
-        Dim k = CostL
-        CostL = CostR
-        CostR = k
+        Dim k = Eq1
+        Eq1 = Eq2
+        Eq2 = k
 
-        Cost = CostL & "," & CostR
+        Pair = Eq1 & "," & Eq2
 
-        SBuild7 = Cost
+        SBuild7 = Pair
 
     End Function
 
     Private Function SBuild8() As String
 
-        Dim Cost As String = SBuild7()
-        Dim Costs() As String = Cost.Split(",")
+        Dim Pair As String = SBuild7()
+        Dim Eqs() As String = Pair.Split(",")
 
-        Dim CostL As String = Costs(0)
-        Dim CostR As String = Costs(1)
+        Dim Eq1 As String = Eqs(0)
+        Dim Eq2 As String = Eqs(1)
 
-        CostL = Exchange(CostL)
+        Eq1 = Exchange(Eq1)
 
         ' The letters are swapped only in the second equation of the reversed pair; the first goes
         ' through Exchange.
-        CostR = CostR.Replace("x", "z")
-        CostR = CostR.Replace("y", "x")
-        CostR = CostR.Replace("z", "y")
+        Eq2 = Eq2.Replace("x", "z")
+        Eq2 = Eq2.Replace("y", "x")
+        Eq2 = Eq2.Replace("z", "y")
 
-        Cost = CostL & "," & CostR
+        Pair = Eq1 & "," & Eq2
 
-        SBuild8 = Cost
+        SBuild8 = Pair
 
     End Function
 
@@ -693,7 +685,7 @@ Public Class BuildSimultaneousEquation
 
         ' The right side is cut off at "=" and added back unchanged; the text must contain "=".
         Dim I As Integer = Equation.IndexOf("=")
-        Dim At2 As String = Equation.Substring(I)
+        Dim RightSide As String = Equation.Substring(I)
         Equation = Equation.Substring(0, I)
 
         MathMethodsBasic.Restore(Equation)
@@ -705,14 +697,14 @@ Public Class BuildSimultaneousEquation
         Equation = Equation.Substring(1)
 
         ' Expects exactly two terms, the x term first; any further piece is dropped.
-        Dim Positionset() As String = Equation.Split(",")
+        Dim Terms() As String = Equation.Split(",")
 
-        Positionset(0) = Positionset(0).Replace("x", "y")
-        Positionset(1) = Positionset(1).Replace("y", "x")
+        Terms(0) = Terms(0).Replace("x", "y")
+        Terms(1) = Terms(1).Replace("y", "x")
 
         ' Example: "+2x+3y=5" splits into "+2x" and "+3y", which become "+2y" and "+3x". The
         ' output is "+3x+2y=5", so the coefficients change places while x stays first.
-        Equation = Positionset(1) & Positionset(0) & At2
+        Equation = Terms(1) & Terms(0) & RightSide
 
         Equation = MathMethodsBasic.Make(Equation)
         Exchange = Equation
