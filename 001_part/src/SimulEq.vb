@@ -325,10 +325,10 @@ Public Class SimulEq
             For Each ELM In ElementsOfOldFm
                 If ELM.Contains("/") Then
                     Dim BufFm As String = MathMethodsBasic.CoTrim(ELM)    'LeastをLeastとBufFmの最小公倍数で更新
-                    Dim DivisionExpression = ELM.IndexOf("/")
+                    Dim IndexOfSlash = ELM.IndexOf("/")
                     ' The denominator text is converted to Integer implicitly, which throws if it
                     ' is not a whole number.
-                    Dim Denominator As Integer = BufFm.Substring(DivisionExpression + 1)
+                    Dim Denominator As Integer = BufFm.Substring(IndexOfSlash + 1)
                     Least = MathMethodsBasic.LCM(Least, Denominator)
                 End If
             Next  'Fmの各要素の中にある分数の分母の最小公倍数を算出。
@@ -381,21 +381,21 @@ Public Class SimulEq
 
         Fm = ""
         For I = 0 To ElementsOfOldFm.Length - 1
-            If ElementsOfOldFm(I).Contains(("x")) Then
+            If ElementsOfOldFm(I).Contains("x") Then
                 Fm &= ElementsOfOldFm(I)
                 ElementsOfOldFm(I) = ""
             End If
         Next
 
         For J = 0 To ElementsOfOldFm.Length - 1
-            If ElementsOfOldFm(J).Contains(("y")) Then
+            If ElementsOfOldFm(J).Contains("y") Then
                 Fm &= ElementsOfOldFm(J)
                 ElementsOfOldFm(J) = ""
             End If
         Next
 
         For K = 0 To ElementsOfOldFm.Length - 1
-            If ElementsOfOldFm(K).Contains(("=")) Then
+            If ElementsOfOldFm(K).Contains("=") Then
                 Fm &= ElementsOfOldFm(K)
                 ElementsOfOldFm(K) = ""
             End If
@@ -662,11 +662,11 @@ Public Class SimulEq
             Dim IndexOfAny As Integer = Fm.IndexOfAny("-+=".ToCharArray, CenterIndexOfFm)
             If IndexOfAny = -1 Then IndexOfAny = Fm.Length
 
-            Dim Point As String = Fm.Substring(LastIndexOf, CenterIndexOfFm - LastIndexOf + 1)
+            Dim Numerator As String = Fm.Substring(LastIndexOf, CenterIndexOfFm - LastIndexOf + 1)
             Dim Denominator As String = Fm.Substring(CenterIndexOfFm + 1, IndexOfAny - CenterIndexOfFm - 1)
             Dim FrontPart As String = Fm.Substring(0, LastIndexOf)
             Dim BackPart As String = Fm.Substring(IndexOfAny)
-            Dim NewDenominator As String = Denominator & Point
+            Dim NewDenominator As String = Denominator & Numerator
 
             Fm = FrontPart & NewDenominator & BackPart
         End While
@@ -805,8 +805,8 @@ Public Class SimulEq
             If CountOfBracket Mod 2 = 0 Then    '括弧が閉じている部分の分数にのみ実行
                 If ELM.Contains("/") Then
                     Dim BufFm As String = MathMethodsBasic.CoTrim(ELM)    'LeastをLeastとBufFmの最小公倍数で更新
-                    Dim DivisionExpression = BufFm.IndexOf("/")
-                    Dim Denominator As Integer = BufFm.Substring(DivisionExpression + 1)
+                    Dim IndexOfSlash = BufFm.IndexOf("/")
+                    Dim Denominator As Integer = BufFm.Substring(IndexOfSlash + 1)
                     Least = MathMethodsBasic.LCM(Least, Denominator)
                 End If
             End If
@@ -1010,8 +1010,8 @@ Public Class SimulEq
         For Each ELM In EachELM
             If ELM.Contains("/") Then
                 Dim BufFm As String = MathMethodsBasic.CoTrim(ELM)    'LeastをLeastとBufFmの最小公倍数で更新
-                Dim DivisionExpression = ELM.IndexOf("/")
-                Dim Denominator As Integer = BufFm.Substring(DivisionExpression + 1)
+                Dim IndexOfSlash = ELM.IndexOf("/")
+                Dim Denominator As Integer = BufFm.Substring(IndexOfSlash + 1)
                 Least = MathMethodsBasic.LCM(Least, Denominator)
             End If
         Next  'Fmの各要素の中にある分数の分母の最小公倍数を算出。
@@ -1112,7 +1112,7 @@ Public Class SimulEq
         Dim TempNewFm1, FmName As String
         Dim VarX, VarY, SolvedY, SolvedX As String
         Dim IndexOfE As Integer
-        Dim TempMultiplier, AddMost1, AddMost2 As Integer
+        Dim TempMultiplier, Multiplier1, Multiplier2 As Integer
         NewStr1 = Fm1
         NewStr2 = Fm2
 
@@ -1307,24 +1307,24 @@ A06:
 
 A07:
         '両方の式を何倍かしてxの係数の絶対値をそろえる場合
-        AddMost1 = MathMethodsBasic.LCM(Math.Abs(CoefficientX1), Math.Abs(CoefficientX2)) \ Math.Abs(CoefficientX1)
-        AddMost2 = MathMethodsBasic.LCM(Math.Abs(CoefficientX1), Math.Abs(CoefficientX2)) \ Math.Abs(CoefficientX2)
+        Multiplier1 = MathMethodsBasic.LCM(Math.Abs(CoefficientX1), Math.Abs(CoefficientX2)) \ Math.Abs(CoefficientX1)
+        Multiplier2 = MathMethodsBasic.LCM(Math.Abs(CoefficientX1), Math.Abs(CoefficientX2)) \ Math.Abs(CoefficientX2)
         If CoefficientX1 * CoefficientX2 > 0 Then   '同符号の場合　減法
             AddOrSub = "-"
         Else                    '異符号の場合　加法
             AddOrSub = "+"
         End If
         Msg(Nm) = X & "の係数の絶対値を等しくするために、" & vbCr & FN(FN1) _
-            & "の両辺を" & AddMost1 & "倍、" & FN(FN2) & "の両辺を" & AddMost2 _
-            & "倍します。" & vbCr & FN(FN1) & "*" & AddMost1 & AddOrSub _
-            & FN(FN2) & "*" & AddMost2
+            & "の両辺を" & Multiplier1 & "倍、" & FN(FN2) & "の両辺を" & Multiplier2 _
+            & "倍します。" & vbCr & FN(FN1) & "*" & Multiplier1 & AddOrSub _
+            & FN(FN2) & "*" & Multiplier2
         Nm += 1
-        NewStr1 = MathMethodsBasic.MltFm(NewStr1, AddMost1.ToString)
-        NewStr2 = MathMethodsBasic.MltFm(NewStr2, AddMost2.ToString)
-        Msg(Nm) = "01" & FN(FN1) & "*" & AddMost1
+        NewStr1 = MathMethodsBasic.MltFm(NewStr1, Multiplier1.ToString)
+        NewStr2 = MathMethodsBasic.MltFm(NewStr2, Multiplier2.ToString)
+        Msg(Nm) = "01" & FN(FN1) & "*" & Multiplier1
         RightAns(Nm) = Make(NewStr1)
         Nm += 1
-        Msg(Nm) = "02" & FN(FN2) & "*" & AddMost2
+        Msg(Nm) = "02" & FN(FN2) & "*" & Multiplier2
         RightAns(Nm) = Make(NewStr2)
         Nm += 1
         Msg(Nm) = "03"
@@ -1335,24 +1335,24 @@ A07:
 
 A08:
         '両方の式を何倍かしてyの係数の絶対値をそろえる場合
-        AddMost1 = MathMethodsBasic.LCM(Math.Abs(CoefficientY1), Math.Abs(CoefficientY2)) \ Math.Abs(CoefficientY1)
-        AddMost2 = MathMethodsBasic.LCM(Math.Abs(CoefficientY1), Math.Abs(CoefficientY2)) \ Math.Abs(CoefficientY2)
+        Multiplier1 = MathMethodsBasic.LCM(Math.Abs(CoefficientY1), Math.Abs(CoefficientY2)) \ Math.Abs(CoefficientY1)
+        Multiplier2 = MathMethodsBasic.LCM(Math.Abs(CoefficientY1), Math.Abs(CoefficientY2)) \ Math.Abs(CoefficientY2)
         If CoefficientY1 * CoefficientY2 > 0 Then   '同符号の場合　減法
             AddOrSub = "-"
         Else                    '異符号の場合　加法
             AddOrSub = "+"
         End If
         Msg(Nm) = Y & "の係数の絶対値を等しくするために、" & vbCr & FN(FN1) _
-            & "の両辺を" & AddMost1 & "倍、" & FN(FN2) & "の両辺を" & AddMost2 _
-            & "倍します。" & vbCr & FN(FN1) & "*" & AddMost1 & AddOrSub _
-            & FN(FN2) & "*" & AddMost2
+            & "の両辺を" & Multiplier1 & "倍、" & FN(FN2) & "の両辺を" & Multiplier2 _
+            & "倍します。" & vbCr & FN(FN1) & "*" & Multiplier1 & AddOrSub _
+            & FN(FN2) & "*" & Multiplier2
         Nm += 1
-        NewStr1 = MathMethodsBasic.MltFm(NewStr1, AddMost1.ToString)
-        NewStr2 = MathMethodsBasic.MltFm(NewStr2, AddMost2.ToString)
-        Msg(Nm) = "01" & FN(FN1) & "*" & AddMost1
+        NewStr1 = MathMethodsBasic.MltFm(NewStr1, Multiplier1.ToString)
+        NewStr2 = MathMethodsBasic.MltFm(NewStr2, Multiplier2.ToString)
+        Msg(Nm) = "01" & FN(FN1) & "*" & Multiplier1
         RightAns(Nm) = Make(NewStr1)
         Nm += 1
-        Msg(Nm) = "02" & FN(FN2) & "*" & AddMost2
+        Msg(Nm) = "02" & FN(FN2) & "*" & Multiplier2
         RightAns(Nm) = Make(NewStr2)
         Nm += 1
         Msg(Nm) = "03"
@@ -1914,8 +1914,8 @@ B03:
                 Param = "+" & Param
                 Dim First As String = Fm.Substring(0, IndexOfAsterisk)
                 Dim Last As String = Fm.Substring(I)
-                Dim Third As String = "(" & Param & ")"
-                Fm = First & Third & Last
+                Dim Middle As String = "(" & Param & ")"
+                Fm = First & Middle & Last
 
             Else
                 Fm = Fm.Replace("*", "")
@@ -1993,21 +1993,21 @@ B03:
     End Function
 
     ''' <summary>
-    ''' Replaces each signed fraction with its decimal value. Denominator here holds the whole
-    ''' signed fraction, e.g. +1/4. A '+' or '-' must precede each '/'.
+    ''' Replaces each signed fraction, e.g. +1/4, with its decimal value. A '+' or '-' must precede
+    ''' each '/'.
     ''' </summary>
     Private Sub ToDecimalFromFraction(ByRef Fm As String) '分数を小数にする
         While Fm.Contains("/")
-            Dim IndexOfE As Integer = Fm.IndexOf("/")
-            Dim LastIndexOfAny As Integer = Fm.LastIndexOfAny("-+".ToCharArray, IndexOfE)
-            Dim IndexOfAny As Integer = Fm.IndexOfAny("-+xy".ToCharArray, IndexOfE)
+            Dim IndexOfSlash As Integer = Fm.IndexOf("/")
+            Dim LastIndexOfAny As Integer = Fm.LastIndexOfAny("-+".ToCharArray, IndexOfSlash)
+            Dim IndexOfAny As Integer = Fm.IndexOfAny("-+xy".ToCharArray, IndexOfSlash)
             If IndexOfAny = -1 Then IndexOfAny = Fm.Length
             Dim LeftSide As String = Fm.Substring(0, LastIndexOfAny)
-            Dim Denominator As String = Fm.Substring(LastIndexOfAny, IndexOfAny - LastIndexOfAny)
+            Dim Fraction As String = Fm.Substring(LastIndexOfAny, IndexOfAny - LastIndexOfAny)
             Dim RightSide As String = Fm.Substring(IndexOfAny)
 
-            Denominator = CDeci(Denominator)
-            Fm = LeftSide & Denominator & RightSide
+            Fraction = CDeci(Fraction)
+            Fm = LeftSide & Fraction & RightSide
         End While
     End Sub
 
@@ -2031,7 +2031,7 @@ B03:
         ' Subtraction first multiplies the second term by -1. '+0' is removed from the left side
         ' only; the constant keeps it.
         Dim Rslt As String
-        Dim FstTrmOfFm1, SndTrmOfFm1 As String
+        Dim LeftOfRslt, RightOfRslt As String
 
         MathMethodsBasic.TakeApart(Fm1)
         Dim EachELMOfOldFm1() As String = MathMethodsBasic.Element
@@ -2050,23 +2050,23 @@ B03:
         End If
         Dim I As Integer = Rslt.IndexOf("=")
 
-        FstTrmOfFm1 = Rslt.Substring(0, I)
-        SndTrmOfFm1 = Rslt.Substring(I)
+        LeftOfRslt = Rslt.Substring(0, I)
+        RightOfRslt = Rslt.Substring(I)
 
-        FstTrmOfFm1 = FstTrmOfFm1.Replace("+0", "")
-        Rslt = FstTrmOfFm1 & SndTrmOfFm1
+        LeftOfRslt = LeftOfRslt.Replace("+0", "")
+        Rslt = LeftOfRslt & RightOfRslt
 
         Return Rslt
     End Function
 
     Private Function VarCount(ByVal Fm As String) As Integer
-        Dim CntOfX As Integer = 0
+        Dim CntOfVar As Integer = 0
         For Each A In Fm
             If Regex.IsMatch(A, "[xy]") Then
-                CntOfX += 1
+                CntOfVar += 1
             End If
         Next
-        Return CntOfX
+        Return CntOfVar
     End Function
 
     ''' <summary>
@@ -2234,7 +2234,7 @@ B03:
         For Each LS In EachELM
             If MathMethodsBasic.VarTrim(LS) = "" Then     '左辺に定数項がある場合
                 MustTranspose = True
-                GoTo BAAAAA
+                GoTo EndOfCheck
             End If
         Next
         MathMethodsBasic.TakeApart(StrRight)
@@ -2245,7 +2245,7 @@ B03:
                 Exit For
             End If
         Next
-BAAAAA:
+EndOfCheck:
     End Function
 
     '同類項をまとめる必要があるかどうかを調べる
