@@ -66,8 +66,6 @@ Public Class FormMain
     End Sub
     Private Sub Skin()
         Dim LMMgn As Integer = 12
-        Dim TLMgn As Integer = 27
-        Dim TxtWd As Integer = 222
         Dim PctHi As Integer = 172
         Dim PctWd As Integer = 320
         Dim BtnLct As Integer = 360
@@ -181,7 +179,7 @@ Public Class FormMain
 
         'Meiryo(key)を使わずにプライベートフォントを使いたいとき
         Dim pfc As New PrivateFontCollection
-        pfc.AddFontFile(Application.StartupPath & "\Parts\MathAppli.ttf")   '参照していればOK（読み取り専用）
+        pfc.AddFontFile(Application.StartupPath & "\Parts\" & BaseFontName)   '参照していればOK（読み取り専用）
         Me.myfnt = New Font(pfc.Families(0), FontSize)
         TxtEq1.Font = myfnt   ' テキストボックスフォントの設定
         TxtEq2.Font = myfnt
@@ -372,7 +370,7 @@ ErrHandle:
                         Case 1 : Curl = CurlM
                         Case Else : Curl = CurlL
                     End Select
-                    AlignData.Add(Curl & "@MeF@" & Blk & "@" & "25" & "@" & LR.ToString)
+                    AlignData.Add(Curl & "@" & MeF & "@" & Blk & "@" & "25" & "@" & LR.ToString)
                 Next
             Case 4
                 For i As Integer = 0 To 4
@@ -383,7 +381,7 @@ ErrHandle:
                         Case 2 : Curl = CurlM
                         Case Else : Curl = CurlL
                     End Select
-                    AlignData.Add(Curl & "@MeF@" & Blk & "@" & "25" & "@" & LR.ToString)
+                    AlignData.Add(Curl & "@" & MeF & "@" & Blk & "@" & "25" & "@" & LR.ToString)
 
                 Next
             Case 6
@@ -397,7 +395,7 @@ ErrHandle:
                         Case 3 : Curl = CurlM
                         Case Else : Curl = CurlL
                     End Select
-                    AlignData.Add(Curl & "@MeF@" & Blk & "@" & "25" & "@" & LR.ToString)
+                    AlignData.Add(Curl & "@" & MeF & "@" & Blk & "@" & "25" & "@" & LR.ToString)
                 Next
         End Select
         Dim Result As String = ""
@@ -423,7 +421,7 @@ ErrHandle:
         Dim LinePitch As Single = 10
         Dim StrkMgn As Single = LinePitch / 10
         Dim myPrvtFonts As New PrivateFontCollection
-        myPrvtFonts.AddFontFile(Application.StartupPath & "\Parts\MathAppli.ttf")
+        myPrvtFonts.AddFontFile(Application.StartupPath & "\Parts\" & BaseFontName)
         MyFont = New Font(myPrvtFonts.Families(0), 12.5)   ' MyFontが大きいため離している
         Dim meiryoFnt As New Font("メイリオ", LinePitch)
 
@@ -433,7 +431,7 @@ ErrHandle:
             For Each Strk As String In Strks      '# で区切られた文字の格納された配列
                 Dim Data() As String = Strk.Split("@")
                 Dim Ltr As String = Data(0), Fnt As String = Data(1)
-                Dim St As Font : If Fnt = "MyF" Then St = MyFont Else St = meiryoFnt
+                Dim St As Font : If Fnt = MyF Then St = MyFont Else St = meiryoFnt
 
                 Dim clr As String = Data(2)
                 Dim myBrush As Brush = Brushes.Black
@@ -487,7 +485,7 @@ ErrHandle:
         Dim LinePitch As Single = 10
         Dim StrkMgn As Single = LinePitch / 10
         Dim myPrvtFonts As New PrivateFontCollection
-        myPrvtFonts.AddFontFile(Application.StartupPath & "\Parts\MathAppli.ttf")
+        myPrvtFonts.AddFontFile(Application.StartupPath & "\Parts\" & BaseFontName)
         MyFont = New Font(myPrvtFonts.Families(0), 12.5)
         Dim meiryoFnt As New Font("メイリオ", LinePitch)
 
@@ -541,7 +539,6 @@ ErrHandle:
         ' Bottom of the content: the y of the last stroke of the last line, plus LFH + 2×LFU = 55.
         ' Data must not be empty, or Last throws.
         GetWorldHeight = CType(Strks(4), Single) + LFH + LFU + LFU
-        GetWorldHeight = GetWorldHeight
 
     End Function
 
@@ -553,7 +550,7 @@ ErrHandle:
             For Each strk As String In strks
                 Dim datas() As String = strk.Split("@")
                 Dim SX As Single = CType(datas(3), Single)
-                If SX > MaxX Then MaxX = CType(datas(3), Single)
+                If SX > MaxX Then MaxX = SX
             Next
         Next
 
@@ -725,7 +722,7 @@ ErrHandle:
                 Next
                 Arrange(O1, O2)
                 Process.Add(Space(LMgn + 2) & O1)
-                Process.Add("$" & AddOrSub & ")" & O2)
+                Process.Add(EqAlign & AddOrSub & RightParenthesis & O2)
                 Dim CL As String = CalcLine(O1, O2)
                 Process.Add("%" & Space(LMgn) & CL)
                 Process.Add("%" & Space(LMgn + 2) & Asterisk(RightAns(Odr)))
@@ -859,7 +856,7 @@ ErrHandle:
 
         ElseIf Msg(Odr) = "03" Then
             Process.Remove(Process.Last)
-            Process.Add("%$" & RightAns(Odr))
+            Process.Add("%" & EqAlign & RightAns(Odr))
 
         Else
             Process.Remove(Process.Last)
@@ -917,7 +914,7 @@ ErrHandle:
         ' KotaeLineMeasure and KotaeLineYL fix where Paint puts the answer underline. The line is
         ' then replaced by a copy indented by 5 spaces.
         KotaeLineMeasure = xx + 14.3F
-        KotaeLineYL = YY + 22
+        KotaeLineYL = YY + LFU
 
         Process.RemoveAt(Process.Count() - 1)
         Process.Add(Space(5) & Msg(LastMessageIndex))
@@ -1031,7 +1028,7 @@ ErrHandle:
         Dim N As Integer = RightAns(Odr).Length - TxtMyAns.Text.Length
         Dim S As String = "(残り" & N & "文字)"
         LblRemain.ForeColor = Color.Gray
-        LblRemain.Text = S.ToString
+        LblRemain.Text = S
     End Sub
 
     Private Sub TxtEq2_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TxtEq2.PreviewKeyDown
@@ -1062,10 +1059,10 @@ ErrHandle:
                             Dim R2 As String = RightAns(n + 1)
                             Arrange(R1, R2)
                             Process.Add(Space(LMgn + 2) & R1)
-                            Process.Add("$" & AddOrSub & ")" & R2)
+                            Process.Add(EqAlign & AddOrSub & RightParenthesis & R2)
                             Dim CalcL As String = CalcLine(R1, R2)
                             Process.Add("%" & Space(LMgn) & CalcL)
-                            Process.Add("%" & "$" & RightAns(n + 2) & Append(n + 2))
+                            Process.Add("%" & EqAlign & RightAns(n + 2) & Append(n + 2))
                             n += 3
                         End If
 
@@ -1106,7 +1103,7 @@ ErrHandle:
     '-------------------------------------------------------------------
     ' カーソルがTextBoxのframeにはいったとき、オーバーフロー表示する
     '-------------------------------------------------------------------
-    Private Sub TxtEq2_MouseEnter(sender As Object, e As EventArgs) Handles TxtEq1.MouseEnter, TxtEq2.MouseEnter
+    Private Sub TxtEq_MouseEnter(sender As Object, e As EventArgs) Handles TxtEq1.MouseEnter, TxtEq2.MouseEnter
 
         Dim txt As TextBox = DirectCast(sender, TextBox)
         If txt.Text <> "" Then
@@ -1195,10 +1192,10 @@ ErrHandle:
 
     Private Sub 操作説明MToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 操作説明MToolStripMenuItem.Click
         Dim Path As String = Application.StartupPath & "\Parts\index.html"
-        Dim myPs As System.Diagnostics.Process = System.Diagnostics.Process.Start(Path)
+        System.Diagnostics.Process.Start(Path)
     End Sub
 
-    Private Sub バージョン情報AToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles バージョン情報ToolStripMenuItem.Click
+    Private Sub バージョン情報ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles バージョン情報ToolStripMenuItem.Click
         Dim ab As AboutBox1 = AboutBox1
         ab.ShowDialog(Me)
         ab.Dispose()
@@ -1213,7 +1210,7 @@ ErrHandle:
 
         Dim S As String = ""
         For i As Integer = 1 To n + 3
-            S &= "§"
+            S &= CalcBar
         Next
         Return S
     End Function
@@ -1281,10 +1278,10 @@ ErrHandle:
         Dim X As Integer = Left + Width
         Dim Y As Integer = Top
         ' The keyboard receives the right edge and the top of this form as "X,Y".
-        Dim Parameters As String = CType(X, String) & "," & CType(Y, String)
+        Dim Parameters As String = X & "," & Y
 
         Dim Path As String = Application.StartupPath & "\Parts\SKSimul.exe"
-        Dim myPs As System.Diagnostics.Process = System.Diagnostics.Process.Start(Path, Parameters)
+        System.Diagnostics.Process.Start(Path, Parameters)
     End Sub
 
     Private Sub 問題シートPToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 問題シートPToolStripMenuItem.Click
@@ -1300,7 +1297,7 @@ ErrHandle:
             ReadData.RemoveAll(Function(s) (s = ""))
             If ReadData.Count > 20 Then
                 Dim Msg1 As String = "問題数が20問を超えています。"
-                Dim ret1 As DialogResult = MessageBox.Show(Me, Msg1, "確認",
+                MessageBox.Show(Me, Msg1, "確認",
                                             MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 Dim Sh As FormSimulSheet = FormSimulSheet
@@ -1309,7 +1306,7 @@ ErrHandle:
             End If
         Else
             Dim Msg2 As String = "問題シートが見つかりません。"
-            Dim Ret2 As DialogResult = MessageBox.Show(Me, Msg2, "確認",
+            MessageBox.Show(Me, Msg2, "確認",
                                             MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
 
