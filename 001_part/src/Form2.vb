@@ -53,10 +53,10 @@ Public Class Form2
             dr(0) = fm
             dr(1) = fm_right(line_index)
 
-            Dim obj = New IsOKAsFormula(fm)
-            Dim ans1 = obj.ResultIsCorrect
-            obj = New IsOKAsFormula(fm_right(line_index))
-            Dim ans2 = obj.ResultIsCorrect
+            Dim check = New IsOKAsFormula(fm)
+            Dim ans1 = check.ResultIsCorrect
+            check = New IsOKAsFormula(fm_right(line_index))
+            Dim ans2 = check.ResultIsCorrect
 
 
             If (ans1 = True AndAlso ans2 = True) Then
@@ -64,9 +64,9 @@ Public Class Form2
                 Try
                     ' Any exception while solving marks the row as erroneous and leaves the
                     ' computed answer blank; an empty message list also ends up here.
-                    Dim obj2 = New SimulEq(fm, fm_right(line_index))
+                    Dim solution = New SimulEq(fm, fm_right(line_index))
                     dr(3) = "○"
-                    Dim msgs = obj2.ResultMsg
+                    Dim msgs = solution.ResultMsg
                     If msgs.Length > max_msg_index Then
                         max_msg_index = msgs.Length
                     End If

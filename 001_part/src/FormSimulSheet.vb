@@ -1,6 +1,6 @@
 Public Class FormSimulSheet
     Public Fm As List(Of String)
-    Private Sub EqSheet_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FormSimulSheet_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Left = FormMain.Left + FormMain.Width
         Me.Top = FormMain.Top
         Me.FormBorderStyle = FormBorderStyle.FixedToolWindow
@@ -21,7 +21,7 @@ Public Class FormSimulSheet
         End With
     End Sub
 
-    Private Sub EqSheet_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Sub FormSimulSheet_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         Dim lbl(Fm.Count - 1) As Label
         For i As Integer = 0 To lbl.Length - 1
             lbl(i) = New Label()

@@ -20,9 +20,9 @@ Public Class Form1
         'フォームの本来の位置へ戻す
         Dim args() As String = System.Environment.GetCommandLineArgs()
         ' Expects "left,top", e.g. "300,200"; a missing or non-numeric argument throws.
-        Dim temp() As String = args(1).Split(CChar(","))
-        Me.Left = CInt(temp(0))
-        Me.Top = CInt(temp(1))
+        Dim position() As String = args(1).Split(","c)
+        Me.Left = CInt(position(0))
+        Me.Top = CInt(position(1))
         '各Buttonのクリックハンドラの設定
         For Each c As Button In Me.Controls
             AddHandler c.Click, AddressOf Btn_Click
