@@ -1089,7 +1089,6 @@ ErrHandle:
         Dim strt As String = e.KeyChar
         Select Case strt
             Case "x", "y", "0" To "9", "-", "+", "=", ")", ".", "/", ChrW(Keys.Back)
-                e.KeyChar = e.KeyChar
             Case "("
                 ' "(" is not marked handled. After ")" is inserted and the caret stepped back, the
                 ' typed "(" lands before it, leaving the caret inside "()".
@@ -1148,7 +1147,6 @@ ErrHandle:
         Dim strt As String = eventArgs.KeyChar
         Select Case strt
             Case "x", "y", "0" To "9", "-", "+", "=", ")", ".", "/", "*", ChrW(Keys.Back)
-                eventArgs.KeyChar = eventArgs.KeyChar
             Case "("
                 TxtMyAns.SelectedText = ")"
                 TxtMyAns.SelectionStart -= 1
